@@ -655,6 +655,83 @@ ExitSub:
     End Sub
 
     ''' <summary>
+    ''' Reads the workbook that the user picks. A cancelled dialog changes nothing.
+    ''' </summary>
+    Private Sub Wczytaj_PLIK()
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            Wczytaj_PLIK(OpenFileDialog1.FileName)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Every row of the workbook's first sheet is a VAT line, rows with the same Dokument one
+    ''' document; the first row names the columns. The grid shows the rows as read and import is
+    ''' enabled. A workbook with no document changes nothing; one that can't be read is reported.
+    ''' </summary>
+    Public Sub Wczytaj_PLIK(_Plik As String)
+        Dim Tabela As New DataTable
+        Dim Dokumenty As New JK_Struktury.Dokumenty_VAT_Class
+        Try
+            Dim Kodowanie As System.Text.Encoding = System.Text.Encoding.GetEncoding(JK_Rejestry.Rejestr_Odczytaj("Kodowanie znaków <Windows-1250/UTF-8>", False).ToString.Trim)
+            Using Plik As IO.Stream = IO.File.OpenRead(_Plik),
+                  Arkusz As ExcelDataReader.IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(Plik, New ExcelDataReader.ExcelReaderConfiguration With {.FallbackEncoding = Kodowanie})
+                If Arkusz.Read() Then
+                    For i As Integer = 0 To Arkusz.FieldCount - 1
+                        Tabela.Columns.Add(Arkusz.GetValue(i) & "", GetType(Object))
+                    Next
+                End If
+                While Arkusz.Read()
+                    Dim Wiersz As DataRow = Tabela.NewRow
+                    For i As Integer = 0 To Tabela.Columns.Count - 1
+                        Wiersz(i) = If(Arkusz.GetValue(i), DBNull.Value)
+                    Next
+                    Tabela.Rows.Add(Wiersz)
+                End While
+            End Using
+
+            For Each Wiersz As DataRow In Tabela.Rows
+                Dim Tekst As Func(Of String, String) = Function(_Kolumna As String) If(Tabela.Columns.Contains(_Kolumna), Wiersz(_Kolumna) & "", "").Trim
+                Dim Liczba As Func(Of String, Decimal) = Function(_Kolumna As String) If(Tekst(_Kolumna) = "", 0D, CDec(Wiersz(_Kolumna)))
+                Dim Data As Func(Of String, Date) = Function(_Kolumna As String) If(Tekst(_Kolumna) = "", Nothing, CDate(Wiersz(_Kolumna)))
+                Dim NrDokumentu As String = Tekst("Dokument")
+                If NrDokumentu = "" Then Continue For
+
+                Dim Dokument As JK_Struktury.Dokument_VAT_Class = Dokumenty.Dokumenty_VAT.Find(Function(d) d.NrDokumentu = NrDokumentu)
+                If Dokument Is Nothing Then
+                    Dokument = New JK_Struktury.Dokument_VAT_Class With {
+                        .NrDokumentu = NrDokumentu, .Rejestr = Tekst("Rejestr"), .JPK_FA = Liczba("JPK_FA"),
+                        .TypRejestru = IIf(Tekst("Typ").ToUpper = "Z", JK_Struktury.Dokument_VAT_Class._TypRejestru.Zakup_VAT, JK_Struktury.Dokument_VAT_Class._TypRejestru.Sprzadaz_VAT),
+                        .FormaPlatnosci = Tekst("FormaPlatnosci"), .Termin = Data("Termin"), .DataWystawienia = Data("DataDok"),
+                        .DataOperacji = Data("DataOpe"), .RodzajTransakcji = Liczba("RodzajTransakcji"), .Waluta = Tekst("Waluta"),
+                        .DataKursu = Data("DataKursu"), .KursLicznik = Liczba("KursL"), .KursMianownik = Liczba("KursM"),
+                        .Kategoria = Tekst("Kategoria"), .Kategoria_Opis = Tekst("KategoriaOpis"), .KorektaDo = Tekst("KorektaDo"),
+                        .Korekta = IIf(Tekst("Korekta").ToUpper = "TAK", JK_Struktury._Tak_Nie.Tak, JK_Struktury._Tak_Nie.Nie),
+                        .JPK_Kody = (From Kod As String In Tekst("KodyJPK").Split(","c) Where Kod.Trim <> ""
+                                     Select New JK_Struktury.JPK_Kod_Class With {.Kod = Kod.Trim}).ToArray}
+                    Dokument.Podmiot.Kod = Tekst("Akronim")
+                    Dokument.Podmiot.NIP = Tekst("Nip")
+                    Dokument.Podmiot.Nazwa = Tekst("Nazwa")
+                    Dokument.Podmiot.CzynnyVAT.CzynnyVAT = Tekst("CzynnyVAT")
+                    Dokumenty.Dokumenty_VAT.Add(Dokument)
+                End If
+                Dokument.Pozycje.Add(New JK_Struktury.Dokument_VAT_Class.Pozycja With {
+                    .StawkaVAT = Tekst("Stawka"), .StawkaVAT_Flaga = Liczba("Flaga"), .Netto = Liczba("Netto"), .VAT = Liczba("Vat"),
+                    .Netto_Wal = Liczba("NettoWal"), .VAT_Wal = Liczba("VatWal"), .Kategoria = Tekst("KategoriaPoz"),
+                    .Kategoria2 = Tekst("Kategoria2"), .Odliczenia = Liczba("Odliczenia"), .RodzajZakupu = Liczba("RodzajZakupu")})
+            Next
+        Catch ex As Exception
+            Form_Status_Dodaj_Opis("#CNie można wczytać pliku " & _Plik & ": " & ex.Message, False, "")
+            Exit Sub
+        End Try
+
+        If Dokumenty.Lenght = 0 Then Exit Sub
+        JK_Dokumenty = Dokumenty
+        DGV.AutoGenerateColumns = False
+        DGV.DataSource = Tabela
+        Button_Zapisz.Enabled = True
+    End Sub
+
+    ''' <summary>
     ''' Changing the filter disables sending, so the data has to be read again before importing.
     ''' </summary>
     Private Sub RB_Data_CheckedChanged(sender As Object, e As EventArgs) Handles RB_Data.CheckedChanged
