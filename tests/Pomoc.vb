@@ -56,10 +56,11 @@ Public Module Pomoc
     Public Function Linie_Statusu() As List(Of String)
         Dim Linie As New List(Of String)
         If Form_Status Is Nothing OrElse Form_Status.IsDisposed Then Return Linie
-        For i As Integer = 0 To RTB_Status.Lines.Length - 1
-            If RTB_Status.Lines(i) = "" Then Continue For
-            RTB_Status.Select(RTB_Status.GetFirstCharIndexFromLine(i), 1)
-            Linie.Add(RTB_Status.SelectionColor.Name & ": " & RTB_Status.Lines(i))
+        Dim Poczatek As Integer = 0
+        For Each Linia As String In RTB_Status.Lines
+            RTB_Status.Select(Poczatek, 1)
+            If Linia <> "" Then Linie.Add(RTB_Status.SelectionColor.Name & ": " & Linia)
+            Poczatek += Linia.Length + 1
         Next
         Return Linie
     End Function
