@@ -6,11 +6,13 @@ Imports Microsoft.Win32
 Public Module JK_Rejestry
     ''' <summary>True: the settings are kept per user; else for the whole machine.</summary>
     Public JK_Rejestry_CurrentUser As Boolean = False
+    ''' <summary>The program's key.</summary>
+    Public ReadOnly JK_Rejestry_Klucz As String = "Software\JK\" & Application.ProductName
 
     ''' <param name="_Wspolny">True: the machine's value, whatever JK_Rejestry_CurrentUser says.</param>
     Private Function Klucz(_Wspolny As Boolean) As RegistryKey
         Dim Galaz As RegistryKey = If(JK_Rejestry_CurrentUser And Not _Wspolny, Registry.CurrentUser, Registry.LocalMachine)
-        Return Galaz.CreateSubKey("Software\JK\" & Application.ProductName)
+        Return Galaz.CreateSubKey(JK_Rejestry_Klucz)
     End Function
 
     ''' <summary>The stored text, "" when there is none.</summary>

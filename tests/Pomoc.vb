@@ -20,7 +20,7 @@ Public Module Pomoc
             cn.Open()
             cmd.ExecuteNonQuery()
         End Using
-        Registry.CurrentUser.DeleteSubKeyTree("Software\JK\" & Application.ProductName, False)
+        Registry.CurrentUser.DeleteSubKeyTree(JK_Rejestry_Klucz, False)
         Form_Status?.Dispose()
         Dim Okno As New Form1
         Okno.Show()
