@@ -26,7 +26,7 @@ End Class
 Public Class Form_Opcje
     Inherits Panel
 
-    Public Lista As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False}
+    Public Lista As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False, .HorizontalScrollbar = True}
     Public Wartosc As New ComboBox With {.Dock = DockStyle.Bottom}
     Public Zapisz As New Button With {.Dock = DockStyle.Bottom, .Text = "Zapisz"}
     Public Zamknij As New Button With {.Dock = DockStyle.Bottom, .Text = "Zamknij"}

@@ -26,5 +26,6 @@ Public Module Module_Form_Status
         RTB_Status.AppendText(_Opis & vbLf)
         RTB_Status.Select(Poczatek, _Opis.Length)
         RTB_Status.SelectionColor = Kolor
+        RTB_Status.Select(RTB_Status.TextLength, 0)
     End Sub
 End Module
