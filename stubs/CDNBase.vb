@@ -87,7 +87,7 @@ Namespace CDNBase
         Public Function Item(_Filtr As Object) As Object
             Using cn As NpgsqlConnection = Baza.Polacz(),
                   cmd As New NpgsqlCommand("SELECT * FROM " & _Tabela(0) & " WHERE " & If(TypeOf _Filtr Is Integer, _Tabela(1) & " = @id", _Filtr), cn)
-                cmd.Parameters.AddWithValue("id", _Filtr)
+                If TypeOf _Filtr Is Integer Then cmd.Parameters.AddWithValue("id", _Filtr)
                 Using rd As NpgsqlDataReader = cmd.ExecuteReader()
                     If Not rd.Read() Then Throw New KeyNotFoundException("Brak obiektu " & _ProgId & " dla: " & _Filtr.ToString)
                     Dim Wynik As Obiekt
