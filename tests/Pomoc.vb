@@ -15,11 +15,7 @@ Public Module Pomoc
 
     ''' <summary>Form1 over the database stand-in loaded anew, with no settings stored, shown.</summary>
     Public Function Nowe_Okno() As Form1
-        Using cn As New NpgsqlConnection(Configuration.ConfigurationManager.ConnectionStrings("Optima").ConnectionString),
-              cmd As New NpgsqlCommand(IO.File.ReadAllText(IO.Path.Combine(Folder, "optima.sql")), cn)
-            cn.Open()
-            cmd.ExecuteNonQuery()
-        End Using
+        Module_JK_Tabele.Tabela_WykonajPolecenie(IO.File.ReadAllText(IO.Path.Combine(Folder, "optima.sql")), False, 0)
         Registry.CurrentUser.DeleteSubKeyTree(JK_Rejestry_Klucz, False)
         Form_Status?.Dispose()
         Dim Okno As New Form1
