@@ -93,15 +93,14 @@ Namespace CDNBase
                     Dim Wynik As Obiekt
                     Select Case _ProgId
                         Case "CDN.Kontrahenci"
-                            Wynik = New CDNHeal.Kontrahent With {.Kod = rd("Knt_Kod"), .NipE = rd("Knt_NipE") & "",
+                            Wynik = New CDNHeal.Kontrahent With {.Kod = rd("Knt_Kod"), .Nazwa = rd("Knt_Nazwa") & "", .NipE = rd("Knt_NipE") & "",
                                 .PodatekVAT = rd("Knt_PodatekVAT"), .Grupa = rd("Knt_Grupa") & "",
                                 .KontoOdb = rd("Knt_KontoOdb") & "", .KontoDost = rd("Knt_KontoDost") & ""}
                             _Sesja.Obiekty.Add(Wynik)
-                        Case "CDN.Waluty" : Wynik = New CDNHeal.Waluta
-                        Case Else : Wynik = New Obiekt
+                        Case "CDN.Waluty" : Wynik = New CDNHeal.Waluta With {.Nazwa = rd.GetString(1)}
+                        Case Else : Wynik = New Obiekt With {.Nazwa = rd.GetString(1)}
                     End Select
                     Wynik.ID = rd.GetInt32(0)
-                    Wynik.Nazwa = If(TypeOf Wynik Is CDNHeal.Kontrahent, rd("Knt_Nazwa") & "", rd.GetString(1))
                     Return Wynik
                 End Using
             End Using
