@@ -61,4 +61,24 @@ Public Class Import_Test
         Assert.Contains("Red: Błąd generowania zapisu VAT! - (FZ/ZAK/02) duplikacja z dokumentem(ami): Lp VAT2: 1 dokument: FZ/ZAK/02 , ", Linie)
         Okno.Close()
     End Sub
+
+    <Fact>
+    Public Sub Stala_data_wplywu_i_typ_kursu_z_listy()
+        Dim Okno As Form1 = Nowe_Okno()
+        Dim Data As DateTimePicker = Kontrolka(Of DateTimePicker)(Okno, "DateTimePicker1")
+        Dim Typ As ComboBox = Kontrolka(Of ComboBox)(Okno, "ComboBox_Waluta")
+        Kontrolka(Of CheckBox)(Okno, "CheckBox2").Checked = True
+        Kontrolka(Of CheckBox)(Okno, "CheckBox_Kurs_Reczny").Checked = False
+        Assert.True(Data.Enabled)
+        Assert.True(Typ.Enabled)
+        Data.Value = New Date(2026, 12, 1)
+        Typ.SelectedValue = "NBP"
+        Importuj(Okno, IO.Path.Combine(Folder, "przyklad.xlsx"))
+
+        Dim Nag As DataRowCollection = Wiersze("SELECT VaN_Dokument, VaN_DataZap, COALESCE(k.WKu_Symbol, ''), VaN_DataKur " &
+                                               "FROM cdn.VatNag LEFT JOIN cdn.WalKursy k ON k.WKu_WKuID = VaN_WKuID ORDER BY VaN_VaNID")
+        Assert.Equal({"FV/SPR/01", New Date(2026, 11, 5), "", DBNull.Value}, Nag(0).ItemArray)
+        Assert.Equal({"FZ/ZAK/02", New Date(2026, 12, 1), "NBP", DBNull.Value}, Nag(1).ItemArray)
+        Okno.Close()
+    End Sub
 End Class
