@@ -270,7 +270,7 @@ Public Class Form1
                         ' In manual mode the rate type is always "<-->", and the combo box is
                         ' ignored. In the other mode the combo must have a selection, otherwise
                         ' SelectedValue is Nothing and the document fails in the outer Catch.
-                        Dim _TypKursu As Object = JK_OPT_Sesja.CreateObject("CDN.TypyKursowWalut").Item("WKu_Symbol='" & IIf(CheckBox_Kurs_Reczny.Checked = True, "<-->", ComboBox_Waluta.SelectedValue.ToString.Trim.Replace("'", "''")) & "'")
+                        Dim _TypKursu As Object = JK_OPT_Sesja.CreateObject("CDN.TypyKursowWalut").Item("WKu_Symbol='" & If(CheckBox_Kurs_Reczny.Checked = True, "<-->", ComboBox_Waluta.SelectedValue.ToString.Trim.Replace("'", "''")) & "'")
 
                         VatSch.TypKursuWaluty = _TypKursu
                         VatSch.TypKursuWalutyDoVAT = _TypKursu
@@ -573,6 +573,7 @@ Koniec:
         Dim dt, dt2 As DataTable
 
         str = sr.ReadToEnd()
+        sr.Close()
 
 
         st2 = ""
@@ -589,6 +590,7 @@ Koniec:
         If dt.Rows.Count = 0 Then
             sr = New IO.StreamReader(JK_LastChar(My.Application.Info.DirectoryPath, "\") & "sql2.txt")
             str = sr.ReadToEnd()
+            sr.Close()
 
             '----------------------------------------------------------
             Tabela_WykonajPolecenie(str, False, 0)
@@ -600,6 +602,7 @@ Koniec:
         If dt2.Rows.Count = 0 Then
             sr = New IO.StreamReader(JK_LastChar(My.Application.Info.DirectoryPath, "\") & "sql3.txt")
             str = sr.ReadToEnd()
+            sr.Close()
 
             '----------------------------------------------------------
             Tabela_WykonajPolecenie(str, False, 0)
@@ -615,6 +618,7 @@ Koniec:
 
         Dim Appl As Object = New CDNBase.Application
 
+        Try
         ' Documents are sent only after a successful login.
         If JK_CDN_Logowanie_OPT("KB;KP", Nothing, Appl, JK_OPT_Login, False) = True Then
             Dodaj_Vat()
@@ -624,11 +628,13 @@ Koniec:
 
         End If
 
-' Wylogowanie runs whether or not the login succeeded.
+        Finally
+' Wylogowanie runs whether or not the login succeeded, and when the import throws.
 ExitSub:
         '---------------------------------------------------------------------------
         Wylogowanie()
         '---------------------------------------------------------------------------
+        End Try
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs)
