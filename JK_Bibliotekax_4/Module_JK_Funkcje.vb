@@ -27,7 +27,7 @@ Public Module Module_JK_Funkcje
     End Sub
 
     ''' <summary>Lets the window process what is pending.</summary>
-    Public Sub oo()
+    Public Sub JK_DoEvents()
         Application.DoEvents()
     End Sub
 

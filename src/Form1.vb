@@ -419,7 +419,7 @@ Public Class Form1
                     'zapisywanie tabeli Vat 
                     '-----------------------------
 
-                    oo()
+                    JK_DoEvents()
 
                     Dim _Txt_ As String = ""
 
@@ -451,7 +451,7 @@ Public Class Form1
                                 End If
                             End If
 
-                            oo()
+                            JK_DoEvents()
                         Catch ex As Exception
                             Form_Status_Dodaj_Opis("#C" & ex.Message, False, "")
                         End Try
@@ -656,7 +656,7 @@ ExitSub:
     End Sub
 
     Private Sub Button_WczytajDane_Click(sender As Object, e As EventArgs) Handles Button_WczytajDane.Click
-        oo()
+        JK_DoEvents()
         Wczytaj_PLIK()
     End Sub
 
