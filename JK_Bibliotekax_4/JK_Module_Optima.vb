@@ -56,7 +56,7 @@ End Module
 
 Public Module Module_KNT
     ''' <summary>"TAK": a VAT record is saved only when no record with its number, type and contractor is.</summary>
-    Public ReadOnly Property __SprawdzDuplikatVATEx As String
+    Public ReadOnly Property Sprawdz_Duplikat_VAT As String
         Get
             Return JK_Rejestry.Rejestr_Odczytaj("Sprawdz_Duplikat_VAT", False)
         End Get

@@ -423,7 +423,7 @@ Public Class Form1
 
                     Dim _Txt_ As String = ""
 
-                    If Module_KNT.__SprawdzDuplikatVATEx.Trim.ToUpper = "TAK" Then
+                    If Module_KNT.Sprawdz_Duplikat_VAT.Trim.ToUpper = "TAK" Then
                         ' A non-empty result is used directly as the list of VaN_VaNID values in
                         ' the IN clause further down. An empty string means no duplicate was
                         ' found, or the check is switched off.
