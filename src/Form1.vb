@@ -421,16 +421,16 @@ Public Class Form1
 
                     JK_DoEvents()
 
-                    Dim _Txt_ As String = ""
+                    Dim _Duplikaty_ID As String = ""
 
                     If Module_KNT.Sprawdz_Duplikat_VAT.Trim.ToUpper = "TAK" Then
                         ' A non-empty result is used directly as the list of VaN_VaNID values in
                         ' the IN clause further down. An empty string means no duplicate was
                         ' found, or the check is switched off.
-                        _Txt_ = VatSch.SprawdzDuplikatVATEx(0)
+                        _Duplikaty_ID = VatSch.SprawdzDuplikatVATEx(0)
                     End If
 
-                    If _Txt_ = "" Then
+                    If _Duplikaty_ID = "" Then
                         Try
                             ' Both blocks are set before saving, so this save does not generate
                             ' settlements or payments for the record.
@@ -458,16 +458,16 @@ Public Class Form1
                     Else
                         ' Duplicates are never saved. The message lists the Lp and document number
                         ' of each existing record that matches.
-                        Dim dt As DataTable = Tabela_Select("VaN_Lp, VaN_Dokument", "cdn.VatNag", "VaN_VaNID in (" & _Txt_ & ")", "", False, 0)
+                        Dim dt As DataTable = Tabela_Select("VaN_Lp, VaN_Dokument", "cdn.VatNag", "VaN_VaNID in (" & _Duplikaty_ID & ")", "", False, 0)
 
-                        Dim _txt_ex As String = ""
+                        Dim _Duplikaty_Opis As String = ""
 
                         For Each row As DataRow In dt.Rows
-                            _txt_ex = _txt_ex & "Lp VAT2: " & row("VaN_Lp").ToString.Trim & " dokument: " & row("VaN_Dokument").Trim
-                            _txt_ex = _txt_ex & " , "
+                            _Duplikaty_Opis = _Duplikaty_Opis & "Lp VAT2: " & row("VaN_Lp").ToString.Trim & " dokument: " & row("VaN_Dokument").Trim
+                            _Duplikaty_Opis = _Duplikaty_Opis & " , "
                         Next
 
-                        Form_Status_Dodaj_Opis("#CBłąd generowania zapisu VAT! - (" & VatSch.Dokument & ") duplikacja z dokumentem(ami): " & _txt_ex, False, "")
+                        Form_Status_Dodaj_Opis("#CBłąd generowania zapisu VAT! - (" & VatSch.Dokument & ") duplikacja z dokumentem(ami): " & _Duplikaty_Opis, False, "")
 
                     End If
 
