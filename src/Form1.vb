@@ -127,7 +127,7 @@ Public Class Form1
             Next
 
 
-            Dim VatSch As New CDNRVAT.VATClass
+            Dim VatSch As CDNRVAT.VATClass
 
             Dim licznik As Integer = 0
 
@@ -148,15 +148,14 @@ Public Class Form1
                     ' Each document gets its own session, so a failure in one document is logged
                     ' and the loop continues with the next.
                     JK_OPT_Sesja = JK_OPT_Login.CreateSession()
-                    Dim Podmiot_Optima As New CDNHeal.Kontrahent
+                    Dim Podmiot_Optima As CDNHeal.Kontrahent
 
                     Form_Status_Dodaj_Opis("Generuję zapisy vat dla: " & _DokumentVat.Podmiot.Kod & _
                                                      " Nr dokumentu: " & _DokumentVat.NrDokumentu, False, "")
                     TSL_Status.Text = "Generuję zapisy vat dla: " & _DokumentVat.Podmiot.Kod & vbCrLf & " Nr dokumentu: " & _DokumentVat.NrDokumentu
                     My.Application.DoEvents()
 
-                    ' Each document gets a new record from AddNew in the current session,
-                    ' replacing the object created before the loop.
+                    ' Each document gets a new record from AddNew in the current session.
                     VatSch = JK_OPT_Sesja.CreateObject("CDN.RejestryVat").AddNew
                     VatSch.JPK_FA = _DokumentVat.JPK_FA
                     VatSch.Dokument = _DokumentVat.NrDokumentu & ""
@@ -262,7 +261,7 @@ Public Class Form1
                     '---------------------------------------------------------------------------------------------------------------------------------------------------------------
                     'waluta
                     '-------------------------
-                    If Not (_DokumentVat.Waluta & "").ToString.Trim = "" And Not (_DokumentVat.Waluta & "").ToString.Trim = "PLN" Then
+                    If Not (_DokumentVat.Waluta & "").Trim = "" And Not (_DokumentVat.Waluta & "").Trim = "PLN" Then
                         Dim _Waluta As CDNHeal.Waluta = JK_OPT_Sesja.CreateObject("CDN.Waluty").Item("WNa_Symbol='" & _DokumentVat.Waluta.Trim.Replace("'", "''") & "'")
                         VatSch.Waluta = _Waluta
                         VatSch.WalutaDoVAT = _Waluta
